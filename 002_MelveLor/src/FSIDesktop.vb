@@ -1,0 +1,401 @@
+Public Class FSIDesktop
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+
+    End Sub
+
+    Private ExcelPath As String
+    Private AdobePath As String
+
+    <STAThread()> _
+    Public Shared Sub Main()
+        Application.Run(New FSIDesktop)
+    End Sub
+
+    Private Sub FSIDesktop_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Dim ExcelDir As String
+        Dim AdobeDir As String
+        Dim TitleSearch As String
+        Dim ipaths As String
+        Dim Interval As String
+        Dim fdrive As String
+        Dim SearchDrive As String
+        Dim SearchResult As String
+        Dim cxFile As String
+        Dim fsd As System.Diagnostics.Process
+        Dim intProcess As Integer
+
+
+        Try
+
+            Dim aProcs() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
+
+            intProcess = 0
+            For Each fsd In aProcs
+                If InStr(fsd.ProcessName.ToString, "MelveLor") > 0 And InStr(fsd.ProcessName.ToString, "MelveLor Menu") = 0 Then
+                    intProcess += 1
+                End If
+            Next
+            If intProcess > 1 Then
+                Application.Exit()
+            End If
+
+
+        Catch ex As Exception
+        End Try
+        AddHandler MyTimer.Tick, New System.EventHandler(AddressOf TimerEventProcessor)
+        Try
+            MyTimer.Interval = 5000
+            MyTimer.Start() ' Start the timer.
+            ActiveProcess = True
+            Dim strDesktopActive As String
+            strDesktopActive = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
+            If strDesktopActive = "yes" Then ActiveProcess = True
+            If strDesktopActive = "no" Then ActiveProcess = False
+        Catch ex As Exception
+        End Try
+
+
+        ipaths = GetSetting("Dorvitia Stream", "Setup", "Desktop_input_path", "")
+        Interval = GetSetting("Dorvitia Stream", "Setup", "Interval_Desktop", "")
+
+        Try
+            cxFile = Dir(ipaths + "\Files\*.html")
+            Do While cxFile <> "" ' Start the loop.
+                ' Use VB's Dir function to return the next file.
+                Dim di As New IO.FileInfo(ipaths + "\Files\" + cxFile)
+                If DateDiff(DateInterval.Day, di.LastWriteTime, Now) >= 7 Then
+                    Kill(ipaths + "\Files\" + cxFile)
+                End If
+                cxFile = Dir()
+            Loop
+        Catch ex As Exception
+        End Try
+
+        Try
+            cxFile = Dir(ipaths + "\Files\*.csv")
+            Do While cxFile <> "" ' Start the loop.
+                ' Use VB's Dir function to return the next file.
+                Dim di As New IO.FileInfo(ipaths + "\Files\" + cxFile)
+                If DateDiff(DateInterval.Day, di.LastWriteTime, Now) >= 7 Then
+                    Kill(ipaths + "\Files\" + cxFile)
+                End If
+                cxFile = Dir()
+            Loop
+        Catch ex As Exception
+        End Try
+
+        Try
+            cxFile = Dir(ipaths + "\Files\*.xml")
+            Do While cxFile <> "" ' Start the loop.
+                ' Use VB's Dir function to return the next file.
+                Dim di As New IO.FileInfo(ipaths + "\Files\" + cxFile)
+                If DateDiff(DateInterval.Day, di.LastWriteTime, Now) >= 7 Then
+                    Kill(ipaths + "\Files\" + cxFile)
+                End If
+                cxFile = Dir()
+            Loop
+        Catch ex As Exception
+        End Try
+
+        Try
+            cxFile = Dir(ipaths + "\PDF\*.xml")
+            Do While cxFile <> "" ' Start the loop.
+                ' Use VB's Dir function to return the next file.
+                Dim di As New IO.FileInfo(ipaths + "\PDF\" + cxFile)
+                If DateDiff(DateInterval.Day, di.LastWriteTime, Now) >= 2 Then
+                    Kill(ipaths + "\PDF\" + cxFile)
+                End If
+                cxFile = Dir()
+            Loop
+        Catch ex As Exception
+        End Try
+
+        Try
+            cxFile = Dir(ipaths + "\Files\*.pdf")
+            Do While cxFile <> "" ' Start the loop.
+                ' Use VB's Dir function to return the next file.
+                Dim di As New IO.FileInfo(ipaths + "\Files\" + cxFile)
+                If DateDiff(DateInterval.Day, di.LastWriteTime, Now) >= 7 Then
+                    Kill(ipaths + "\Files\" + cxFile)
+                End If
+                cxFile = Dir()
+            Loop
+        Catch ex As Exception
+        End Try
+
+        Try
+
+            fdrive = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
+            ExcelDir = Dir(fdrive)
+            TitleSearch = CStr(38)
+            TitleSearch = System.Environment.GetFolderPath(CInt(TitleSearch))
+            SearchDrive = Mid(TitleSearch, 1, 2)
+
+            If ExcelDir = "EXCEL.EXE" Then
+                ExcelPath = fdrive
+            Else
+                SearchResult = FindFiles(SearchDrive, TitleSearch + "\Microsoft Office\")
+            End If
+
+        Catch ex As Exception
+        End Try
+
+        Try
+
+            fdrive = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
+            AdobeDir = Dir(fdrive)
+            TitleSearch = CStr(38)
+            TitleSearch = System.Environment.GetFolderPath(CInt(TitleSearch))
+            SearchDrive = Mid(TitleSearch, 1, 2)
+
+            If AdobeDir = "AcroRd32.exe" Then
+                AdobePath = fdrive
+            Else
+                SearchResult = FindAdobe(SearchDrive, TitleSearch + "\Adobe\")
+            End If
+
+        Catch ex As Exception
+        End Try
+
+    End Sub
+
+    Function FindFiles(ByVal sSearchDir As String, ByVal Path As String) As String
+
+        Dim DirList() As String
+        Dim I As Integer
+        Dim CurrItm As String
+        Dim DirCount As Integer
+        Dim tFileList As String
+        Dim tloopcount As Integer
+
+        Try
+
+            If Microsoft.VisualBasic.Right(Path, 1) <> "\" Then Path = Path & "\"
+
+            CurrItm = Dir(Path & "*.*", FileAttribute.Directory)
+
+            Do While Len(CurrItm)
+
+                If CurrItm <> ("..") And CurrItm <> (".") Then
+
+                    'Use bitwise comparison to make sure FileAttribute.Directory is really an attribute and not part of the file name.
+                    If GetAttr(Path & CurrItm) And FileAttribute.Directory Then
+
+                        ReDim Preserve DirList(DirCount)
+                        DirList(DirCount) = CurrItm
+                        DirCount = DirCount + 1
+
+                    Else '!!!!!!!!!! FILENAMES
+
+                        tFileList = tFileList & "," & CurrItm     'comma delimited
+
+                    End If
+
+                End If
+
+                CurrItm = Dir()
+
+            Loop
+
+            'recursive call to FindFiles for subdirectories
+            For I = 0 To DirCount - 1
+                tFileList = tFileList & "," & FindFiles(DirList(I), Path & DirList(I) & "\")
+                tloopcount = InStr(1, tFileList, "EXCEL.EXE")
+                If tloopcount > 0 Then
+                    ExcelPath = Path & DirList(I) & "\EXCEL.EXE"
+                    SaveSetting("Dorvitia Stream", "Setup", "ExcelPath", Trim(ExcelPath))
+                    Exit For
+                End If
+            Next
+            FindFiles = "(" & sSearchDir & "|" & Mid(tFileList, 2) & ")" 'should strip leading comma
+
+            DirList = Nothing
+
+        Catch ex As Exception
+
+
+        End Try
+
+    End Function
+    Function FindAdobe(ByVal sSearchDir As String, ByVal Path As String) As String
+
+        Dim DirList() As String
+        Dim I As Integer
+        Dim CurrItm As String
+        Dim DirCount As Integer
+        Dim tFileList As String
+        Dim tloopcount As Integer
+
+        Try
+
+            If Microsoft.VisualBasic.Right(Path, 1) <> "\" Then Path = Path & "\"
+
+            CurrItm = Dir(Path & "*.*", FileAttribute.Directory)
+
+            Do While Len(CurrItm)
+
+                If CurrItm <> ("..") And CurrItm <> (".") Then
+
+                    'Use bitwise comparison to make sure FileAttribute.Directory is really an attribute and not part of the file name.
+                    If GetAttr(Path & CurrItm) And FileAttribute.Directory Then
+
+                        ReDim Preserve DirList(DirCount)
+                        DirList(DirCount) = CurrItm
+                        DirCount = DirCount + 1
+
+                    Else '!!!!!!!!!! FILENAMES
+
+                        tFileList = tFileList & "," & CurrItm     'comma delimited
+
+                    End If
+
+                End If
+
+                CurrItm = Dir()
+
+            Loop
+
+            'recursive call to FindFiles for subdirectories
+            For I = 0 To DirCount - 1
+                tFileList = tFileList & "," & FindFiles(DirList(I), Path & DirList(I) & "\")
+                tloopcount = InStr(1, tFileList, "AcroRd32.exe")
+                If tloopcount > 0 Then
+                    AdobePath = Path & DirList(I) & "\Reader\AcroRd32.exe"
+                    SaveSetting("Dorvitia Stream", "Setup", "AdobePath", Trim(AdobePath))
+                    Exit For
+                End If
+            Next
+            FindAdobe = "(" & sSearchDir & "|" & Mid(tFileList, 2) & ")" 'should strip leading comma
+
+            DirList = Nothing
+
+        Catch ex As Exception
+
+
+        End Try
+
+    End Function
+
+    Sub TimerEventProcessor(ByVal myObject As Object, ByVal myEventArgs As EventArgs)
+
+
+        Dim MyIED As Integer
+        Dim firstChar As String
+        Dim cxfile As String
+        Dim filesdrive As String
+        Dim filesdir As String
+        Dim Interval As String
+        Dim DriveFind As String
+        Dim InputFilePath As String
+        Dim DestFileName As String
+        Dim SourceFileName As String
+
+
+        Try
+
+            Interval = GetSetting("Dorvitia Stream", "Setup", "Interval_Desktop", "")
+            If Interval = "" Then
+                Interval = "10"
+            End If
+            MyTimer.Interval = CInt(Interval) * 1000
+
+            ActiveProcess = False
+            Dim strDesktopActive As String
+            strDesktopActive = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
+            If strDesktopActive = "yes" Then ActiveProcess = True
+            If strDesktopActive = "no" Then ActiveProcess = False
+
+            If ActiveProcess = True Then
+
+                filesdrive = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
+                InputFilePath = GetSetting("Dorvitia Stream", "Setup", "Desktop_input_path", "")
+                firstChar = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
+
+                filesdir = Dir(filesdrive)
+
+                cxfile = Dir(firstChar)
+
+                MyIED = CInt(Int((Now.Millisecond + 1) * (Now.Minute + 1) * (Now.Second + 1) * (Rnd() + 1)))
+
+                DriveFind = Dir(InputFilePath + "\*.xml")
+                If Len(DriveFind) > 5 Then
+                    SourceFileName = InputFilePath + "\" + DriveFind
+                    DestFileName = InputFilePath + "\Files\Web" + CStr(MyIED) + DriveFind
+                    FileCopy(SourceFileName, DestFileName)
+                    Kill(SourceFileName)
+                    Shell("explorer.exe " & """" & DestFileName & """", AppWinStyle.MaximizedFocus)
+
+                End If
+
+                DriveFind = Dir(InputFilePath + "\*.csv")
+                If Len(DriveFind) > 5 And filesdir = "EXCEL.EXE" Then
+                    SourceFileName = InputFilePath + "\" + DriveFind
+                    DestFileName = InputFilePath + "\Files\CSV" + CStr(MyIED) + "_" + DriveFind
+                    FileCopy(SourceFileName, DestFileName)
+                    Kill(SourceFileName)
+                    Dim myString1 As String
+                    Dim myString2 As String
+                    myString1 = """" & filesdrive & """"
+                    myString2 = """" & DestFileName & """"
+                    Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
+                End If
+
+                DriveFind = Dir(InputFilePath + "\*.html")
+                If Len(DriveFind) > 5 Then
+                    SourceFileName = InputFilePath + "\" + DriveFind
+                    DestFileName = InputFilePath + "\Files\" + DriveFind
+                    FileCopy(SourceFileName, DestFileName)
+                    Kill(SourceFileName)
+                    Shell("explorer.exe " & """" & DestFileName & """", AppWinStyle.MaximizedFocus)
+                End If
+
+                DriveFind = Dir(InputFilePath + "\PDF\*.pdf")
+                If Len(DriveFind) > 5 And cxfile = "AcroRd32.exe" Then
+                    SourceFileName = InputFilePath + "\PDF\" + DriveFind
+                    DestFileName = InputFilePath + "\Files\PDF" + CStr(MyIED) + "_" + DriveFind
+                    FileCopy(SourceFileName, DestFileName)
+                    Kill(SourceFileName)
+                    Dim myString1 As String
+                    Dim myString2 As String
+                    myString1 = """" & firstChar & """"
+                    myString2 = """" & DestFileName & """"
+                    Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
+                End If
+
+            End If
+
+        Catch ex As Exception
+
+
+        End Try
+
+
+    End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Try
+            If FSD_Display = False Then
+                Dim NewSetup As New FSD_Setup
+                NewSetup.Show()
+                FSD_Display = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles MenuItem2.Click
+        Application.Exit()
+    End Sub
+
+End Class
