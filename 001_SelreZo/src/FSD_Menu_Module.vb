@@ -8,6 +8,7 @@ Module FSD_Menu_Module
 
 Public Sub Main()
     FSD_Display = False
+    Application.Run(New FSIDesktopMenu)
 End Sub
 
 End Module

@@ -44,7 +44,8 @@ Public Class FSIDesktop
                 End If
             Next
             If intProcess > 1 Then
-                Application.Exit()
+                NotifyIcon1.Dispose()
+                End
             End If
 
 
@@ -343,7 +344,7 @@ Public Class FSIDesktop
                     Kill(SourceFileName)
                     Dim myString1 As String
                     Dim myString2 As String
-                    myString1 = """" & filesdrive & """"
+                    myString1 = """" & IO.Path.GetFullPath(filesdrive) & """"
                     myString2 = """" & DestFileName & """"
                     Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
                 End If
@@ -365,7 +366,7 @@ Public Class FSIDesktop
                     Kill(SourceFileName)
                     Dim myString1 As String
                     Dim myString2 As String
-                    myString1 = """" & firstChar & """"
+                    myString1 = """" & IO.Path.GetFullPath(firstChar) & """"
                     myString2 = """" & DestFileName & """"
                     Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
                 End If
@@ -395,6 +396,7 @@ Public Class FSIDesktop
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles MenuItem2.Click
+        NotifyIcon1.Dispose()
         Application.Exit()
     End Sub
 
