@@ -35,9 +35,9 @@ Public Class DesktopTests
     ''' </summary>
     Private Function ProgramFiles() As String
         Dim root = MakeFolder(files:=False)
-        Directory.CreateDirectory(root & "/Microsoft Office/Office16")
+        Directory.CreateDirectory(root & "/Microsoft Office/root/Office16")
         Directory.CreateDirectory(root & "/Adobe/Acrobat DC/Reader")
-        File.Copy(Stubs() & "/EXCEL.EXE", root & "/Microsoft Office/Office16/EXCEL.EXE")
+        File.Copy(Stubs() & "/EXCEL.EXE", root & "/Microsoft Office/root/Office16/EXCEL.EXE")
         File.Copy(Stubs() & "/AcroRd32.exe", root & "/Adobe/Acrobat DC/Reader/AcroRd32.exe")
         Return root.Replace("/", "\")
     End Function
@@ -56,7 +56,7 @@ Public Class DesktopTests
         Dim root = ProgramFiles()
         desk.FindFiles("", root & "\Microsoft Office\")
         desk.FindAdobe("", root & "\Adobe\")
-        Assert.Equal(root & "\Microsoft Office\Office16\EXCEL.EXE", Setting("ExcelPath"))
+        Assert.Equal(root & "\Microsoft Office\root\Office16\EXCEL.EXE", Setting("ExcelPath"))
         Assert.Equal(root & "\Adobe\Acrobat DC\Reader\AcroRd32.exe", Setting("AdobePath"))
     End Sub
 
@@ -84,7 +84,7 @@ Public Class DesktopTests
     Public Sub TimerMovesAndOpensEachKindWhileActive()
         Dim root = ProgramFiles()
         Environment.SetEnvironmentVariable("PATH", Stubs() & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Save("ExcelPath", root & "\Microsoft Office\Office16\EXCEL.EXE")
+        Save("ExcelPath", root & "\Microsoft Office\root\Office16\EXCEL.EXE")
         Save("AdobePath", root & "\Adobe\Acrobat DC\Reader\AcroRd32.exe")
         Save("Desktop_Active", "yes")
         Dim arriving = {Made("report.xml"), Made("data.csv"), Made("page.html"), Made("PDF/doc.pdf")}

@@ -43,7 +43,7 @@ Partial Public Class FSIDesktopMenu
     ''' Checks run in a fixed order, and each failure exits before anything later is saved. The
     ''' folder path is saved before the interval is checked, so for example a valid folder with
     ''' interval "abc" saves the path, shows both messages and leaves the old interval in the
-    ''' registry. Any exception is swallowed with no message.
+    ''' registry. An exception shows its message.
     ''' </summary>
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Try
@@ -103,6 +103,7 @@ Partial Public Class FSIDesktopMenu
             End If
             SaveSetting("Dorvitia Stream", "Setup", "Interval_Desktop", txtSeconds.Text)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -137,6 +138,7 @@ Partial Public Class FSIDesktopMenu
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

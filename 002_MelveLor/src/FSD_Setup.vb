@@ -109,6 +109,7 @@ Public Class FSD_Setup
 
         Catch ex As Exception
 
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -138,6 +139,7 @@ Public Class FSD_Setup
 
         Catch ex As Exception
 
+            MsgBox(ex.Message)
         End Try
     End Sub
 

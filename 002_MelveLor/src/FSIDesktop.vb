@@ -211,7 +211,7 @@ Public Class FSIDesktop
                 tFileList = tFileList & "," & FindFiles(DirList(I), Path & DirList(I) & "\")
                 tloopcount = InStr(1, tFileList, "EXCEL.EXE")
                 If tloopcount > 0 Then
-                    ExcelPath = Path & DirList(I) & "\EXCEL.EXE"
+                    If Dir(Path & DirList(I) & "\EXCEL.EXE") <> "" Then ExcelPath = Path & DirList(I) & "\EXCEL.EXE"
                     SaveSetting("Dorvitia Stream", "Setup", "ExcelPath", Trim(ExcelPath))
                     Exit For
                 End If
