@@ -39,7 +39,7 @@ Public Class FSIDesktop
 
             intProcess = 0
             For Each fsd In aProcs
-                If InStr(fsd.ProcessName.ToString, "MelveLor") > 0 And InStr(fsd.ProcessName.ToString, "MelveLor Menu") = 0 Then
+                If InStr(fsd.ProcessName, "MelveLor") > 0 And InStr(fsd.ProcessName, "MelveLor Menu") = 0 Then
                     intProcess += 1
                 End If
             Next
@@ -136,8 +136,7 @@ Public Class FSIDesktop
 
             fdrive = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
             ExcelDir = Dir(fdrive)
-            TitleSearch = CStr(38)
-            TitleSearch = System.Environment.GetFolderPath(CInt(TitleSearch))
+            TitleSearch = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
             SearchDrive = Mid(TitleSearch, 1, 2)
 
             If ExcelDir = "EXCEL.EXE" Then
@@ -153,8 +152,7 @@ Public Class FSIDesktop
 
             fdrive = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
             AdobeDir = Dir(fdrive)
-            TitleSearch = CStr(38)
-            TitleSearch = System.Environment.GetFolderPath(CInt(TitleSearch))
+            TitleSearch = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
             SearchDrive = Mid(TitleSearch, 1, 2)
 
             If AdobeDir = "AcroRd32.exe" Then
