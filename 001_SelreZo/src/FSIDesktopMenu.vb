@@ -49,20 +49,16 @@ Partial Public Class FSIDesktopMenu
         Try
             Dim Exists As Boolean
             Dim FileExists As Boolean
-            Dim InputFolder As String
             Dim diInput As IO.DirectoryInfo
-            Dim CSVFolder As String
             Dim diCSV As IO.DirectoryInfo
 
             Exists = False
             FileExists = False
 
             'test to ensure Input path exists
-            InputFolder = "ffff"
-            diInput = New IO.DirectoryInfo(InputFolder)
             ' Blank or all-space text gives the same "not found" message as a missing folder.
             If Len(Trim(FSDesktopInput.Text)) > 0 Then
-                diInput = New IO.DirectoryInfo(Trim(FSDesktopInput.Text)) ' reassign to actual value not ""
+                diInput = New IO.DirectoryInfo(Trim(FSDesktopInput.Text))
                 Exists = diInput.Exists
                 If Exists = False Then
                     Me.lblInputFound.Text = "The Input Folder is not found"
@@ -77,9 +73,7 @@ Partial Public Class FSIDesktopMenu
             End If
 
             'test to ensure Files folder exists in Input path
-            CSVFolder = "ffff"
-            diCSV = New IO.DirectoryInfo(CSVFolder)
-            diCSV = New IO.DirectoryInfo(Trim(FSDesktopInput.Text) & "\Files") ' reassign to actual value not ""
+            diCSV = New IO.DirectoryInfo(Trim(FSDesktopInput.Text) & "\Files")
             Exists = diCSV.Exists()
             If Exists = False Then
                 MsgBox("Input Folder must contain a sub-folder called Files ")
@@ -114,14 +108,11 @@ Partial Public Class FSIDesktopMenu
     Private Sub cmdActivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdActivate.Click
         Try
             Dim Exists As Boolean
-            Dim InputFolder As String
             Dim diInput As IO.DirectoryInfo
 
             'test to ensure Input path exists
-            InputFolder = "ffff"
-            diInput = New IO.DirectoryInfo(InputFolder)
             If Len(Trim(FSDesktopInput.Text)) > 0 Then
-                diInput = New IO.DirectoryInfo(Trim(FSDesktopInput.Text)) ' reassign to actual value not ""
+                diInput = New IO.DirectoryInfo(Trim(FSDesktopInput.Text))
                 Exists = diInput.Exists()
                 If Exists = False Then
                     Me.lblInputFound.Text = "The Input Folder is not found"

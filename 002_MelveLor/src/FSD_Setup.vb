@@ -60,10 +60,7 @@ Public Class FSD_Setup
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Try
             Dim setupPassed As Boolean = False
-            Dim path As String
-
-            path = "ffff"
-            Dim dir As New DirectoryInfo(path)
+            Dim dir As DirectoryInfo
 
             ' Trim rejects whitespace-only input, but the untrimmed text is what gets saved.
             If Len(Trim(Me.FSDesktopInput.Text)) > 0 Then
@@ -80,8 +77,7 @@ Public Class FSD_Setup
                 Exit Sub
             End If
 
-            path = "ffff"
-            Dim dirFiles As New DirectoryInfo(path)
+            Dim dirFiles As DirectoryInfo
             ' For example, an input of C:\In is checked as C:\In\Files.
             dirFiles = New DirectoryInfo(Trim(Me.FSDesktopInput.Text) & "\Files")
             If dirFiles.Exists = False Then
@@ -119,8 +115,7 @@ Public Class FSD_Setup
     ''' </summary>
     Private Sub cmdActivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdActivate.Click
         Try
-            Dim path As String = "ffff"
-            Dim dir As New DirectoryInfo(path)
+            Dim dir As DirectoryInfo
             If Len(Trim(Me.FSDesktopInput.Text)) > 0 Then
                 dir = New DirectoryInfo(Trim(Me.FSDesktopInput.Text))
                 If dir.Exists = False Then
