@@ -13,15 +13,15 @@ Partial Public Class FSIDesktopMenu
     ''' and the interval already in the box.
     ''' </summary>
     Private Sub FSIDesktopMenu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Desktop_measure As String
+        Dim Desktop_Active As String
         Dim Interval_Desktop As String
         Dim Desktop_input_path As String
 
         ActiveProcess = False
-        Desktop_measure = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
+        Desktop_Active = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
         ' Only the exact lowercase text "yes" counts as active, so a missing value, "no" or "Yes"
         ' all show the process as not active.
-        If Desktop_measure = "yes" Then       'boolean text only allowed
+        If Desktop_Active = "yes" Then       'boolean text only allowed
             ActiveProcess = True
             Me.lblActive.Text = "Dorvitia Stream Desktop process is active"
         Else
@@ -50,7 +50,7 @@ Partial Public Class FSIDesktopMenu
             Dim Exists As Boolean
             Dim FileExists As Boolean
             Dim diInput As IO.DirectoryInfo
-            Dim diCSV As IO.DirectoryInfo
+            Dim diFiles As IO.DirectoryInfo
 
             Exists = False
             FileExists = False
@@ -73,8 +73,8 @@ Partial Public Class FSIDesktopMenu
             End If
 
             'test to ensure Files folder exists in Input path
-            diCSV = New IO.DirectoryInfo(Trim(FSDesktopInput.Text) & "\Files")
-            Exists = diCSV.Exists()
+            diFiles = New IO.DirectoryInfo(Trim(FSDesktopInput.Text) & "\Files")
+            Exists = diFiles.Exists()
             If Exists = False Then
                 MsgBox("Input Folder must contain a sub-folder called Files ")
                 Exit Sub

@@ -21,18 +21,18 @@ Public Class FSD_Setup
 
     Private Sub FSD_Setup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim DesktopActive As String
-        Dim FSDesktopInput As String
-        Dim FSDIntervalSeconds As String
+        Dim Desktop_Active As String
+        Dim Desktop_input_path As String
+        Dim Interval_Desktop As String
 
         ' ActiveProcess is the module-wide flag, so it is reset before the registry value decides
         ' its state.
         ActiveProcess = False
 
-        DesktopActive = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
+        Desktop_Active = GetSetting("Dorvitia Stream", "Setup", "Desktop_Active", "")
         ' Any value other than the exact lowercase "yes" counts as inactive, including a missing
         ' key, which returns the empty default.
-        If DesktopActive = "yes" Then   'process is already active
+        If Desktop_Active = "yes" Then   'process is already active
             ActiveProcess = True
             lblActive.Text = "MelveLor process is active"
         Else
@@ -40,14 +40,14 @@ Public Class FSD_Setup
             lblActive.Text = "MelveLor process is NOT active"
         End If
 
-        FSDesktopInput = GetSetting("Dorvitia Stream", "Setup", "Desktop_input_path", "")
-        FSDIntervalSeconds = GetSetting("Dorvitia Stream", "Setup", "Interval_Desktop", "")
+        Desktop_input_path = GetSetting("Dorvitia Stream", "Setup", "Desktop_input_path", "")
+        Interval_Desktop = GetSetting("Dorvitia Stream", "Setup", "Interval_Desktop", "")
 
-        Me.FSDesktopInput.Text = FSDesktopInput
+        Me.FSDesktopInput.Text = Desktop_input_path
         ' An empty stored interval keeps the designer default of 5 in the box, while an empty
         ' stored path empties the path box.
-        If FSDIntervalSeconds <> "" Then
-            Me.txtSeconds.Text = FSDIntervalSeconds
+        If Interval_Desktop <> "" Then
+            Me.txtSeconds.Text = Interval_Desktop
         End If
 
     End Sub
