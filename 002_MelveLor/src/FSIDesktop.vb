@@ -20,16 +20,16 @@ Public Class FSIDesktop
 
     Private Sub FSIDesktop_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim ExcelDir As String
-        Dim AdobeDir As String
-        Dim TitleSearch As String
+        Dim ExcelName As String
+        Dim AdobeName As String
+        Dim ProgramFiles As String
         Dim ipaths As String
         Dim Interval As String
-        Dim fdrive As String
+        Dim SavedPath As String
         Dim SearchDrive As String
         Dim SearchResult As String
         Dim cxFile As String
-        Dim fsd As System.Diagnostics.Process
+        Dim Proc As System.Diagnostics.Process
         Dim intProcess As Integer
 
 
@@ -38,8 +38,8 @@ Public Class FSIDesktop
             Dim aProcs() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
 
             intProcess = 0
-            For Each fsd In aProcs
-                If InStr(fsd.ProcessName, "MelveLor") > 0 And InStr(fsd.ProcessName, "MelveLor Menu") = 0 Then
+            For Each Proc In aProcs
+                If InStr(Proc.ProcessName, "MelveLor") > 0 And InStr(Proc.ProcessName, "MelveLor Menu") = 0 Then
                     intProcess += 1
                 End If
             Next
@@ -134,15 +134,15 @@ Public Class FSIDesktop
 
         Try
 
-            fdrive = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
-            ExcelDir = Dir(fdrive)
-            TitleSearch = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-            SearchDrive = Mid(TitleSearch, 1, 2)
+            SavedPath = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
+            ExcelName = Dir(SavedPath)
+            ProgramFiles = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
+            SearchDrive = Mid(ProgramFiles, 1, 2)
 
-            If ExcelDir = "EXCEL.EXE" Then
-                ExcelPath = fdrive
+            If ExcelName = "EXCEL.EXE" Then
+                ExcelPath = SavedPath
             Else
-                SearchResult = FindFiles(SearchDrive, TitleSearch + "\Microsoft Office\")
+                SearchResult = FindFiles(SearchDrive, ProgramFiles + "\Microsoft Office\")
             End If
 
         Catch ex As Exception
@@ -150,15 +150,15 @@ Public Class FSIDesktop
 
         Try
 
-            fdrive = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
-            AdobeDir = Dir(fdrive)
-            TitleSearch = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
-            SearchDrive = Mid(TitleSearch, 1, 2)
+            SavedPath = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
+            AdobeName = Dir(SavedPath)
+            ProgramFiles = System.Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
+            SearchDrive = Mid(ProgramFiles, 1, 2)
 
-            If AdobeDir = "AcroRd32.exe" Then
-                AdobePath = fdrive
+            If AdobeName = "AcroRd32.exe" Then
+                AdobePath = SavedPath
             Else
-                SearchResult = FindAdobe(SearchDrive, TitleSearch + "\Adobe\")
+                SearchResult = FindAdobe(SearchDrive, ProgramFiles + "\Adobe\")
             End If
 
         Catch ex As Exception
@@ -173,7 +173,7 @@ Public Class FSIDesktop
         Dim CurrItm As String
         Dim DirCount As Integer
         Dim tFileList As String
-        Dim tloopcount As Integer
+        Dim FoundAt As Integer
 
         Try
 
@@ -207,8 +207,8 @@ Public Class FSIDesktop
             'recursive call to FindFiles for subdirectories
             For I = 0 To DirCount - 1
                 tFileList = tFileList & "," & FindFiles(DirList(I), Path & DirList(I) & "\")
-                tloopcount = InStr(1, tFileList, "EXCEL.EXE")
-                If tloopcount > 0 Then
+                FoundAt = InStr(1, tFileList, "EXCEL.EXE")
+                If FoundAt > 0 Then
                     If Dir(Path & DirList(I) & "\EXCEL.EXE") <> "" Then ExcelPath = Path & DirList(I) & "\EXCEL.EXE"
                     SaveSetting("Dorvitia Stream", "Setup", "ExcelPath", Trim(ExcelPath))
                     Exit For
@@ -231,7 +231,7 @@ Public Class FSIDesktop
         Dim CurrItm As String
         Dim DirCount As Integer
         Dim tFileList As String
-        Dim tloopcount As Integer
+        Dim FoundAt As Integer
 
         Try
 
@@ -265,8 +265,8 @@ Public Class FSIDesktop
             'recursive call to FindFiles for subdirectories
             For I = 0 To DirCount - 1
                 tFileList = tFileList & "," & FindFiles(DirList(I), Path & DirList(I) & "\")
-                tloopcount = InStr(1, tFileList, "AcroRd32.exe")
-                If tloopcount > 0 Then
+                FoundAt = InStr(1, tFileList, "AcroRd32.exe")
+                If FoundAt > 0 Then
                     AdobePath = Path & DirList(I) & "\Reader\AcroRd32.exe"
                     SaveSetting("Dorvitia Stream", "Setup", "AdobePath", Trim(AdobePath))
                     Exit For
@@ -286,13 +286,13 @@ Public Class FSIDesktop
     Sub TimerEventProcessor(ByVal myObject As Object, ByVal myEventArgs As EventArgs)
 
 
-        Dim MyIED As Integer
-        Dim firstChar As String
-        Dim cxfile As String
-        Dim filesdrive As String
-        Dim filesdir As String
+        Dim RandomNumber As Integer
+        Dim SavedAdobePath As String
+        Dim AdobeName As String
+        Dim SavedExcelPath As String
+        Dim ExcelName As String
         Dim Interval As String
-        Dim DriveFind As String
+        Dim FoundFile As String
         Dim InputFilePath As String
         Dim DestFileName As String
         Dim SourceFileName As String
@@ -314,59 +314,59 @@ Public Class FSIDesktop
 
             If ActiveProcess = True Then
 
-                filesdrive = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
+                SavedExcelPath = GetSetting("Dorvitia Stream", "Setup", "ExcelPath", "")
                 InputFilePath = GetSetting("Dorvitia Stream", "Setup", "Desktop_input_path", "")
-                firstChar = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
+                SavedAdobePath = GetSetting("Dorvitia Stream", "Setup", "AdobePath", "")
 
-                filesdir = Dir(filesdrive)
+                ExcelName = Dir(SavedExcelPath)
 
-                cxfile = Dir(firstChar)
+                AdobeName = Dir(SavedAdobePath)
 
-                MyIED = CInt(Int((Now.Millisecond + 1) * (Now.Minute + 1) * (Now.Second + 1) * (Rnd() + 1)))
+                RandomNumber = CInt(Int((Now.Millisecond + 1) * (Now.Minute + 1) * (Now.Second + 1) * (Rnd() + 1)))
 
-                DriveFind = Dir(InputFilePath + "\*.xml")
-                If Len(DriveFind) > 5 Then
-                    SourceFileName = InputFilePath + "\" + DriveFind
-                    DestFileName = InputFilePath + "\Files\Web" + CStr(MyIED) + DriveFind
+                FoundFile = Dir(InputFilePath + "\*.xml")
+                If Len(FoundFile) > 5 Then
+                    SourceFileName = InputFilePath + "\" + FoundFile
+                    DestFileName = InputFilePath + "\Files\Web" + CStr(RandomNumber) + FoundFile
                     FileCopy(SourceFileName, DestFileName)
                     Kill(SourceFileName)
                     Shell("explorer.exe " & """" & DestFileName & """", AppWinStyle.MaximizedFocus)
 
                 End If
 
-                DriveFind = Dir(InputFilePath + "\*.csv")
-                If Len(DriveFind) > 5 And filesdir = "EXCEL.EXE" Then
-                    SourceFileName = InputFilePath + "\" + DriveFind
-                    DestFileName = InputFilePath + "\Files\CSV" + CStr(MyIED) + "_" + DriveFind
+                FoundFile = Dir(InputFilePath + "\*.csv")
+                If Len(FoundFile) > 5 And ExcelName = "EXCEL.EXE" Then
+                    SourceFileName = InputFilePath + "\" + FoundFile
+                    DestFileName = InputFilePath + "\Files\CSV" + CStr(RandomNumber) + "_" + FoundFile
                     FileCopy(SourceFileName, DestFileName)
                     Kill(SourceFileName)
-                    Dim myString1 As String
-                    Dim myString2 As String
-                    myString1 = """" & IO.Path.GetFullPath(filesdrive) & """"
-                    myString2 = """" & DestFileName & """"
-                    Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
+                    Dim QuotedProgram As String
+                    Dim QuotedFile As String
+                    QuotedProgram = """" & IO.Path.GetFullPath(SavedExcelPath) & """"
+                    QuotedFile = """" & DestFileName & """"
+                    Shell(QuotedProgram & " " & QuotedFile, AppWinStyle.MaximizedFocus)
                 End If
 
-                DriveFind = Dir(InputFilePath + "\*.html")
-                If Len(DriveFind) > 5 Then
-                    SourceFileName = InputFilePath + "\" + DriveFind
-                    DestFileName = InputFilePath + "\Files\" + DriveFind
+                FoundFile = Dir(InputFilePath + "\*.html")
+                If Len(FoundFile) > 5 Then
+                    SourceFileName = InputFilePath + "\" + FoundFile
+                    DestFileName = InputFilePath + "\Files\" + FoundFile
                     FileCopy(SourceFileName, DestFileName)
                     Kill(SourceFileName)
                     Shell("explorer.exe " & """" & DestFileName & """", AppWinStyle.MaximizedFocus)
                 End If
 
-                DriveFind = Dir(InputFilePath + "\PDF\*.pdf")
-                If Len(DriveFind) > 5 And cxfile = "AcroRd32.exe" Then
-                    SourceFileName = InputFilePath + "\PDF\" + DriveFind
-                    DestFileName = InputFilePath + "\Files\PDF" + CStr(MyIED) + "_" + DriveFind
+                FoundFile = Dir(InputFilePath + "\PDF\*.pdf")
+                If Len(FoundFile) > 5 And AdobeName = "AcroRd32.exe" Then
+                    SourceFileName = InputFilePath + "\PDF\" + FoundFile
+                    DestFileName = InputFilePath + "\Files\PDF" + CStr(RandomNumber) + "_" + FoundFile
                     FileCopy(SourceFileName, DestFileName)
                     Kill(SourceFileName)
-                    Dim myString1 As String
-                    Dim myString2 As String
-                    myString1 = """" & IO.Path.GetFullPath(firstChar) & """"
-                    myString2 = """" & DestFileName & """"
-                    Shell(myString1 & " " & myString2, AppWinStyle.MaximizedFocus)
+                    Dim QuotedProgram As String
+                    Dim QuotedFile As String
+                    QuotedProgram = """" & IO.Path.GetFullPath(SavedAdobePath) & """"
+                    QuotedFile = """" & DestFileName & """"
+                    Shell(QuotedProgram & " " & QuotedFile, AppWinStyle.MaximizedFocus)
                 End If
 
             End If
